@@ -532,9 +532,11 @@ ErrGetServers:
 		
         lblObjPerms.Text = "Permissions for User '" & dmoUser.Name & "' in Database '" & Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstDatabases, lstDatabases.SelectedIndex) & "' on Server '" & strServer & "'"
 
-		'Enable permission changes
+		'Enable permission changes, except for dbo
 		If strCurrUser <> "dbo" Then
 			tabMain.TabPages.Item(1).Enabled = True
+		Else
+			tabMain.TabPages.Item(1).Enabled = False
 		End If
 		
 		lstPerms.Items.Clear()
@@ -892,5 +894,76 @@ ErrGetServers:
 		End If
 		' Rebuilds the list and boxes from the server so they show the stored state.
 		FillPermsList()
+	End Sub
+	'Grant or revoke an explicit permission when its box is ticked
+	Private Sub chkSelect_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Select, "Select", chkSelect.CheckState)
+	End Sub
+	
+	Private Sub chkInsert_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Insert, "Insert", chkInsert.CheckState)
+	End Sub
+	
+	Private Sub chkUpdate_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Update, "Update", chkUpdate.CheckState)
+	End Sub
+	
+	Private Sub chkDelete_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Delete, "Delete", chkDelete.CheckState)
+	End Sub
+	
+	Private Sub chkDRI_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_References, "References", chkDRI.CheckState)
+	End Sub
+	
+	Private Sub chkExecute_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Execute, "Execute", chkExecute.CheckState)
+	End Sub
+	
+	'Add the login and, if asked, a database user for it
+	Private Sub cmdAddLogin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+		On Error GoTo Err_AddLogin
+		
+		Dim objLogin As New SQLDMO.Login
+		Dim objUser As SQLDMO.User
+		Dim strUser As String 'the new database user name
+		
+		Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+		
+		'Add the Windows NT user or group login
+		objLogin.Name = txtLogin.Text
+		If chkWinNTGroup.CheckState = System.Windows.Forms.CheckState.Checked Then
+			objLogin.Type = SQLDMO.SQLDMO_LOGIN_TYPE.SQLDMOLogin_NTGroup
+		Else
+			objLogin.Type = SQLDMO.SQLDMO_LOGIN_TYPE.SQLDMOLogin_NTUser
+		End If
+		dmoServer.Logins.Add(objLogin)
+		
+		'Add a user for the login to the selected database, with the roles asked for
+		If chkAddUser.CheckState = System.Windows.Forms.CheckState.Checked And lstDatabases.SelectedIndex >= 0 Then
+			strUser = txtLogin.Text
+			If chkDefaultNames.CheckState <> System.Windows.Forms.CheckState.Checked Then
+				strUser = InputBox("Database user name for the '" & txtLogin.Text & "' login:", "Add Database User", txtLogin.Text)
+			End If
+			objUser = New SQLDMO.User
+			objUser.Name = strUser
+			objUser.Login = txtLogin.Text
+			dmoDB.Users.Add(objUser)
+			If chkReader.CheckState = System.Windows.Forms.CheckState.Checked Then dmoDB.DatabaseRoles.Item("db_datareader").AddMember(strUser)
+			If chkWriter.CheckState = System.Windows.Forms.CheckState.Checked Then dmoDB.DatabaseRoles.Item("db_datawriter").AddMember(strUser)
+			If chkDDL.CheckState = System.Windows.Forms.CheckState.Checked Then dmoDB.DatabaseRoles.Item("db_ddladmin").AddMember(strUser)
+		End If
+		
+		'Refresh the logins and the database lists
+		FillLoginsList()
+		If lstDatabases.SelectedIndex >= 0 Then lstDatabases_SelectedIndexChanged(lstDatabases, New System.EventArgs())
+		
+		Me.Cursor = System.Windows.Forms.Cursors.Default
+		
+		Exit Sub
+		
+Err_AddLogin: 
+		Me.Cursor = System.Windows.Forms.Cursors.Default
+		MsgBox(Err.Description, 16, "Unable to Add Login")
 	End Sub
 End Class
