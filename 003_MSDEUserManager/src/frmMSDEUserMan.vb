@@ -943,7 +943,7 @@ ErrGetServers:
 		If chkAddUser.CheckState = System.Windows.Forms.CheckState.Checked And lstDatabases.SelectedIndex >= 0 Then
 			strUser = txtLogin.Text
 			If chkDefaultNames.CheckState <> System.Windows.Forms.CheckState.Checked Then
-				strUser = InputBox("Database user name for the '" & txtLogin.Text & "' login:", "Add Database User", txtLogin.Text)
+				strUser = InputBox("Database user name:", "Add Database User", txtLogin.Text)
 			End If
 			objUser = New SQLDMO.User
 			objUser.Name = strUser
