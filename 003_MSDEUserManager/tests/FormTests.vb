@@ -11,6 +11,7 @@ Public Class FormTests
     Private WithEvents answerer As New Timer With {.Interval = 50}
     Private answer As DialogResult
     Private caption As String
+    Private message As String
 
     Public Sub New()
         form.Show()
@@ -22,7 +23,7 @@ Public Class FormTests
         form.Dispose()
     End Sub
 
-    'The next message box is closed with this answer, and its caption kept
+    'The next message box is closed with this answer, and its caption and text kept
     Private Sub Expect(ByVal result As DialogResult)
         caption = Nothing
         answer = result
@@ -34,6 +35,7 @@ Public Class FormTests
             If box IsNot form Then
                 answerer.Stop()
                 caption = box.Text
+                message = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
                 box.DialogResult = answer
                 Exit For
             End If
@@ -148,6 +150,7 @@ Public Class FormTests
         Expect(DialogResult.Yes)
         RightClick(form.lstLogins, "HARBOR\Clerks")
         Assert.Equal("Remove Login from (local)", caption)
+        Assert.Contains("is a user in 1 database(s): 'Freight'.", message)
         Assert.DoesNotContain("HARBOR\Clerks", Items(form.lstLogins))
         Assert.Contains("sa", Items(form.lstLogins))
     End Sub
