@@ -253,10 +253,14 @@ End Class
 Public MustInherit Class DBObject
     Inherits NamedObject
     Public SystemObject As Boolean
+    Friend ReadOnly ObjectType As SQLDMO_OBJECT_TYPE
+    'The rights that can be granted on this kind of object (15: Select, Insert, Update, Delete)
+    Friend ReadOnly Applicable As SQLDMO_PRIVILEGE_TYPE
 
-    Friend MustOverride ReadOnly Property ObjectType() As SQLDMO_OBJECT_TYPE
-    'The rights that can be granted on this kind of object
-    Friend MustOverride ReadOnly Property Applicable() As SQLDMO_PRIVILEGE_TYPE
+    Protected Sub New(ByVal ObjectType As SQLDMO_OBJECT_TYPE, ByVal Applicable As SQLDMO_PRIVILEGE_TYPE)
+        Me.ObjectType = ObjectType
+        Me.Applicable = Applicable
+    End Sub
 
     Public Sub Grant(ByVal Privileges As SQLDMO_PRIVILEGE_TYPE, ByVal GranteeNames As Object)
         If Privileges = SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_AllObjectPrivs Then Privileges = Applicable
@@ -280,65 +284,33 @@ End Class
 Public Class Table2
     Inherits DBObject
 
-    Friend Overrides ReadOnly Property ObjectType() As SQLDMO_OBJECT_TYPE
-        Get
-            Return SQLDMO_OBJECT_TYPE.SQLDMOObj_UserTable
-        End Get
-    End Property
-
-    Friend Overrides ReadOnly Property Applicable() As SQLDMO_PRIVILEGE_TYPE
-        Get
-            Return SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_AllObjectPrivs And Not SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Execute
-        End Get
-    End Property
+    Public Sub New()
+        MyBase.New(SQLDMO_OBJECT_TYPE.SQLDMOObj_UserTable, SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_AllObjectPrivs And Not SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Execute)
+    End Sub
 End Class
 
 Public Class View2
     Inherits DBObject
 
-    Friend Overrides ReadOnly Property ObjectType() As SQLDMO_OBJECT_TYPE
-        Get
-            Return SQLDMO_OBJECT_TYPE.SQLDMOObj_View
-        End Get
-    End Property
-
-    Friend Overrides ReadOnly Property Applicable() As SQLDMO_PRIVILEGE_TYPE
-        Get
-            Return 15
-        End Get
-    End Property
+    Public Sub New()
+        MyBase.New(SQLDMO_OBJECT_TYPE.SQLDMOObj_View, 15)
+    End Sub
 End Class
 
 Public Class StoredProcedure2
     Inherits DBObject
 
-    Friend Overrides ReadOnly Property ObjectType() As SQLDMO_OBJECT_TYPE
-        Get
-            Return SQLDMO_OBJECT_TYPE.SQLDMOObj_StoredProcedure
-        End Get
-    End Property
-
-    Friend Overrides ReadOnly Property Applicable() As SQLDMO_PRIVILEGE_TYPE
-        Get
-            Return SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Execute
-        End Get
-    End Property
+    Public Sub New()
+        MyBase.New(SQLDMO_OBJECT_TYPE.SQLDMOObj_StoredProcedure, SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Execute)
+    End Sub
 End Class
 
 Public Class UserDefinedFunction
     Inherits DBObject
 
-    Friend Overrides ReadOnly Property ObjectType() As SQLDMO_OBJECT_TYPE
-        Get
-            Return SQLDMO_OBJECT_TYPE.SQLDMOObj_UserDefinedFunction
-        End Get
-    End Property
-
-    Friend Overrides ReadOnly Property Applicable() As SQLDMO_PRIVILEGE_TYPE
-        Get
-            Return 15
-        End Get
-    End Property
+    Public Sub New()
+        MyBase.New(SQLDMO_OBJECT_TYPE.SQLDMOObj_UserDefinedFunction, 15)
+    End Sub
 End Class
 
 Public Class SQLObjectList
