@@ -895,6 +895,7 @@ ErrGetServers:
 		' Rebuilds the list and boxes from the server so they show the stored state.
 		FillPermsList()
 	End Sub
+	
 	'Grant or revoke an explicit permission when its box is ticked
 	Private Sub chkSelect_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		If Not blnListSetup Then AddOrRevokePerm(SQLDMO.SQLDMO_PRIVILEGE_TYPE.SQLDMOPriv_Select, "Select", chkSelect.CheckState)
