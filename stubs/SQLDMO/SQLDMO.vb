@@ -189,9 +189,10 @@ Public Class Database2
 
     Friend Function FindGrantee(ByVal Name As String) As NamedObject
         Name = Name.Trim("["c, "]"c)
-        If Users.Find(Name) IsNot Nothing Then Return Users.Find(Name)
-        If DatabaseRoles.Find(Name) IsNot Nothing Then Return DatabaseRoles.Find(Name)
-        Throw Catalog.Fail("User or role '" & Name & "' does not exist in this database.")
+        Dim found As NamedObject = Users.Find(Name)
+        If found Is Nothing Then found = DatabaseRoles.Find(Name)
+        If found Is Nothing Then Throw Catalog.Fail("User or role '" & Name & "' does not exist in this database.")
+        Return found
     End Function
 End Class
 
