@@ -165,8 +165,13 @@ namespace CreateEventSource
             //clear the status bar
             sbStatusBar.Text = "";
 
+            if ( txtEventSourceName.Text.Length == 0 )
+            {
+                //display message to enter the event source name
+                sbStatusBar.Text = "Please specify an event source.";
+            }
             //check to see if the source already exists
-            if ( EventLog.SourceExists( txtEventSourceName.Text ))
+            else if ( EventLog.SourceExists( txtEventSourceName.Text ))
             {
                 //display message if source exists
                 sbStatusBar.Text = "The event source already exists.";

@@ -53,10 +53,13 @@ namespace CreateEventSource.Tests
         }
 
         [Fact]
-        public void WriteLogEntry_WithoutSource_AsksForOne()
+        public void WithoutSource_BothButtonsAskForOne()
         {
             using (var form = Open("", "no source"))
+            {
+                Assert.Equal("Please specify an event source.", Click(form, "cmdCreateEventSource"));
                 Assert.Equal("Please specify an event source.", Click(form, "cmdWriteLogEntry"));
+            }
         }
     }
 }

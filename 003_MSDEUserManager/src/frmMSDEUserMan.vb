@@ -153,6 +153,7 @@ Friend Class frmMSDEUserMan
 		
 		'Create server object, connect to database
 		strServer = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstServers, lstServers.SelectedIndex)
+		If Not dmoServer Is Nothing Then dmoServer.DisConnect()
 		' LoginSecure makes the connection use Windows authentication. Login and password are
 		' passed as Missing so the optional COM arguments are left out.
 		dmoServer = New SQLDMO.SQLServer2Class
@@ -260,6 +261,7 @@ Err_Connect:
 		txtHelp.Text = strBuffer
         strBuffer = ""
 		
+LoadServers: 
 		On Error GoTo ErrGetServers
 		dmoApp = New SQLDMO.Application
 		Dim strTheServers As SQLDMO.NameList = dmoApp.ListAvailableSQLServers()
@@ -278,7 +280,7 @@ Err_Connect:
 ErrLoadHelp: 
 		MsgBox(Err.Description, 64, "Unable to Open Help File")
 		
-		Exit Sub
+		Resume LoadServers
 		
 
 ErrGetServers: 

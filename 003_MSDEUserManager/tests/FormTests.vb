@@ -32,7 +32,7 @@ Public Class FormTests
 
     Private Sub answerer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles answerer.Tick
         For Each box As Form In Application.OpenForms
-            If box IsNot form Then
+            If TypeOf box IsNot frmMSDEUserMan Then
                 answerer.Stop()
                 caption = box.Text
                 message = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
@@ -78,6 +78,20 @@ Public Class FormTests
     Public Sub Start_FillsHelpAndServers()
         Assert.StartsWith("User Login and Permissions Manager", form.txtHelp.Text)
         Assert.Equal({"(local)", "OFFICE2\BACKUP"}, Items(form.lstServers))
+
+        'Without Help.txt the error is shown and the servers are listed all the same
+        Dim help As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Help.txt")
+        IO.File.Move(help, help & ".away")
+        Try
+            Expect(DialogResult.OK)
+            Using other As New frmMSDEUserMan()
+                other.Show()
+                Assert.Equal("Unable to Open Help File", caption)
+                Assert.Equal({"(local)", "OFFICE2\BACKUP"}, Items(other.lstServers))
+            End Using
+        Finally
+            IO.File.Move(help & ".away", help)
+        End Try
     End Sub
 
     <Fact>

@@ -58,7 +58,7 @@ Partial Public Class frmMain
     Private Sub lbBaloon_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbBaloon.MouseEnter
 
         ' Change the cursor appearance when entering the Baloon label
-        Dim cursorTemp As New Cursor(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("CursorApp.baloon.cur"))
+        Static cursorTemp As New Cursor(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("CursorApp.baloon.cur"))
         Me.Cursor = cursorTemp
 
     End Sub

@@ -1,4 +1,5 @@
 using System;
+using System.Configuration;
 using System.Data;
 using System.Data.SqlClient;
 
@@ -16,12 +17,18 @@ namespace RemExtServer
 		public DataSet GetDataSet()
 		{
 			DataSet ds = new DataSet("ProductsBySupplier");
-			SqlConnection conn = new SqlConnection("Data Source=localhost;Database=Northwind;uid=sa;pwd=;");
-			conn.Open();
-			SqlDataAdapter da = new SqlDataAdapter("SELECT * FROM Products WHERE SupplierID = '2'", conn);
-			// Clients find the rows under the table name Products.
-			da.Fill(ds, "Products");
-			conn.Close();
+			SqlConnection conn = new SqlConnection(ConfigurationManager.ConnectionStrings["Northwind"].ConnectionString);
+			try
+			{
+				conn.Open();
+				SqlDataAdapter da = new SqlDataAdapter("SELECT * FROM Products WHERE SupplierID = '2'", conn);
+				// Clients find the rows under the table name Products.
+				da.Fill(ds, "Products");
+			}
+			finally
+			{
+				conn.Close();
+			}
 			return ds;
 		}
 	}

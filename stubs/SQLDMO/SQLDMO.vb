@@ -119,6 +119,12 @@ Public Class SQLServer2
         Logins = server.Logins
         Databases = server.Databases
     End Sub
+
+    'Lets go of the server; its data stays as it was left
+    Public Sub DisConnect()
+        Logins = Nothing
+        Databases = Nothing
+    End Sub
 End Class
 
 Public Class SQLServer2Class
