@@ -51,7 +51,6 @@ namespace DriveInfo
 
 		public DriveInfo (string strDrive)
 		{
-			int i;
             StringBuilder strVolumeName;
             StringBuilder strFileSystemName;
 
@@ -65,8 +64,7 @@ namespace DriveInfo
                 strFileSystemName = new StringBuilder(256);
                 // Both buffers pass their Capacity as the size, so the API writes at most 256
                 // characters into each.
-                i = (int)GetVolumeInformation(ref strDrive, strVolumeName, strVolumeName.Capacity, ref m_iSerialNumber, ref m_iMaxFileNameLength, ref m_iFileSystemFlags, strFileSystemName, strFileSystemName.Capacity);
-                if ((i > 0))
+                if ((GetVolumeInformation(ref strDrive, strVolumeName, strVolumeName.Capacity, ref m_iSerialNumber, ref m_iMaxFileNameLength, ref m_iFileSystemFlags, strFileSystemName, strFileSystemName.Capacity) > 0))
                 {
                     m_strVolumeNameBuffer = strVolumeName.ToString();
                     m_strFileSystemName = strFileSystemName.ToString();
