@@ -180,7 +180,7 @@ Friend Class frmMSDEUserMan
                         ' ItemData keeps the 1-based collection index because skipping system
                         ' databases makes list position and collection index differ. For example,
                         ' if four system databases come first, list index 0 carries 5.
-                        lstDatabases.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(.Databases.Item(intCtr).Name, CInt(intCtr)))
+                        lstDatabases.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(.Databases.Item(intCtr).Name, intCtr))
                     End If
                 Next
             End If
@@ -328,7 +328,7 @@ ErrGetServers:
 			For intCtr = 1 To dmoDB.Tables.Count
 				'Skip system tables
 				If Not dmoDB.Tables.Item((intCtr)).SystemObject Then
-					lstTables.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(dmoDB.Tables.Item(intCtr).Name, CInt(intCtr)))
+					lstTables.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(dmoDB.Tables.Item(intCtr).Name, intCtr))
 				End If
 			Next 
 			
@@ -336,7 +336,7 @@ ErrGetServers:
 			lstViews.Items.Clear()
 			For intCtr = 1 To dmoDB.Views.Count
 				If Not dmoDB.Views.Item((intCtr)).SystemObject Then
-					lstViews.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(dmoDB.Views.Item(intCtr).Name, CInt(intCtr)))
+					lstViews.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(dmoDB.Views.Item(intCtr).Name, intCtr))
 				End If
 			Next 
 			
@@ -344,7 +344,7 @@ ErrGetServers:
 			lstProcs.Items.Clear()
 			For intCtr = 1 To dmoDB.StoredProcedures.Count
 				If Not dmoDB.StoredProcedures.Item(intCtr).SystemObject Then
-					lstProcs.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(dmoDB.StoredProcedures.Item(intCtr).Name, CInt(intCtr)))
+					lstProcs.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(dmoDB.StoredProcedures.Item(intCtr).Name, intCtr))
 				End If
 			Next 
 			
@@ -399,7 +399,7 @@ ErrGetServers:
                         
                         'Get the databases where the login has user accts
                         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-                        UserDBs = CType(dmoServer.Logins.Item(intCtr).EnumDatabaseMappings, SQLDMO.QueryResults2)
+                        UserDBs = dmoServer.Logins.Item(intCtr).EnumDatabaseMappings
                         Me.Cursor = System.Windows.Forms.Cursors.Default
 												
 						With UserDBs
@@ -514,7 +514,7 @@ ErrGetServers:
 		'Get each role and determine if this user is a member of the role
 		With dmoUser
             lblRoles.Text = .Name & " Roles"
-			For intCtr = 1 To CShort(dmoDB.DatabaseRoles.Count)
+			For intCtr = 1 To dmoDB.DatabaseRoles.Count
 				If .IsMember(dmoDB.DatabaseRoles.Item(intCtr).Name) Then
 					intIndex = lstRoles.Items.Add(dmoDB.DatabaseRoles.Item(intCtr).Name)
                     ' Set reader and writer flags
@@ -871,7 +871,7 @@ ErrGetServers:
 	Private Sub AddOrRevokePerm(ByRef lngDMOPriv As Integer, ByRef strPerm As String, ByRef intValue As Short)
 		Dim blnPermExists As Boolean
 		
-		For intCtr = 0 To CShort(lstPerms.Items.Count - 1)
+		For intCtr = 0 To lstPerms.Items.Count - 1
             If Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstPerms, intCtr) = strPerm & " (" & Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstUsers, lstUsers.SelectedIndex) & ")" Then
                 blnPermExists = True
                 Exit For
