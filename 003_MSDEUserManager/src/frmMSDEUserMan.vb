@@ -364,12 +364,8 @@ ErrGetServers:
 	'Delete this login
 	Private Sub lstLogins_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstLogins.MouseDown
 		' MouseButtons.Left is &H100000 and Right is &H200000, so integer division gives the VB6
-		' codes 1 for left and 2 for right. Keys.Shift, Control and Alt likewise divide down to 1,
-		' 2 and 4.
+		' codes 1 for left and 2 for right.
 		Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-        Dim X As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsY(eventArgs.Y)
         Dim UserDBs As SQLDMO.QueryResults2
 		Dim strLogin As String 'Login name
 		Dim strAdminGroup As String 'Admin login group
@@ -450,9 +446,6 @@ ErrGetServers:
 	
 	Private Sub lstRoles_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstRoles.MouseDown
 		Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsY(eventArgs.Y)
 		Dim rsRoleName As String
 		Dim objRole As SQLDMO.DatabaseRole
 		With lstRoles
@@ -547,9 +540,6 @@ ErrGetServers:
 	'Remove this user
 	Private Sub lstUsers_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstUsers.MouseDown
         Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-		Dim X As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsY(eventArgs.Y)
 		With lstUsers
 			'Remove selected user
 			If Button = 2 And .SelectedIndex >= 0 Then
@@ -707,10 +697,7 @@ ErrGetServers:
 	'Remove public permissions
 	Private Sub lstPerms_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstPerms.MouseDown
         Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim strPerm As String 'Selected item
-		Dim X As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsX(eventArgs.X)
-		Dim Y As Single = Microsoft.VisualBasic.Compatibility.VB6.PixelsToTwipsY(eventArgs.Y)
 		With lstPerms
 			If Button = 2 And .SelectedIndex >= 0 Then
 				strPerm = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstPerms, .SelectedIndex)

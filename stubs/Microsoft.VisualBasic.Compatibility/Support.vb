@@ -17,15 +17,6 @@ Namespace VB6
             LB.Items(Index) = New ListBoxItem(LB.Items(Index).ToString(), ItemData)
         End Sub
 
-        'A twip is 1/1440 inch; the screen has 96 pixels an inch
-        Public Function PixelsToTwipsX(ByVal X As Double) As Double
-            Return X * 15
-        End Function
-
-        Public Function PixelsToTwipsY(ByVal Y As Double) As Double
-            Return Y * 15
-        End Function
-
         'The program's folder, without a trailing separator
         Public Function GetPath() As String
             Return System.AppDomain.CurrentDomain.BaseDirectory.TrimEnd(System.IO.Path.DirectorySeparatorChar)
