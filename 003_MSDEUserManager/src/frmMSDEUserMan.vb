@@ -193,7 +193,7 @@ Friend Class frmMSDEUserMan
 		'Display the error dialog
 Err_Connect: 
 		Me.Cursor = System.Windows.Forms.Cursors.Default
-		MsgBox(Err.Description, 16, "Unable to Connect to '" & strServer & "' Instance")
+		MsgBox(Err.Description, MsgBoxStyle.Critical, "Unable to Connect to '" & strServer & "' Instance")
 	End Sub
 	
     'Fill the lstLogins list
@@ -278,13 +278,13 @@ LoadServers:
 		'*** Error handlers ***
 		
 ErrLoadHelp: 
-		MsgBox(Err.Description, 64, "Unable to Open Help File")
+		MsgBox(Err.Description, MsgBoxStyle.Information, "Unable to Open Help File")
 		
 		Resume LoadServers
 		
 
 ErrGetServers: 
-		MsgBox(Err.Description, 16, "Unable to Obtain Server Name List")
+		MsgBox(Err.Description, MsgBoxStyle.Critical, "Unable to Obtain Server Name List")
 	End Sub
 	
 	Private Sub lstDatabases_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstDatabases.SelectedIndexChanged
@@ -385,7 +385,7 @@ ErrGetServers:
 				If InStr(strAdminGroup, " " & strLogin & " ") > 0 Or InStr(strLogin, "Administrator") > 0 Then
 					'Developer is trying to delete one of the principal administrative logins
 					strMsg = "You can't remove the '" & strLogin & "' administrative login."
-					MsgBox(strMsg, 16, "Login Removal Prohibited")
+					MsgBox(strMsg, MsgBoxStyle.Critical, "Login Removal Prohibited")
 					Exit Sub
 				End If
 				
@@ -427,7 +427,7 @@ ErrGetServers:
 
                         strMsg = strMsg & vbCrLf & vbCrLf & "Confirm removal of the '" & strLogin & "' login?"
 						'Confirm and execute
-						If MsgBox(strMsg, 36, "Remove Login from " & strServer) = 6 Then
+						If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Remove Login from " & strServer) = MsgBoxResult.Yes Then
 							' Removal is by collection index, so the loop must end right after.
 							' The collection shrinks and FillLoginsList reuses intCtr.
 							dmoServer.Logins.Item(intCtr).Remove()
@@ -456,10 +456,10 @@ ErrGetServers:
 				'Prevent developer from removing the user from the most basic database role
 				If rsRoleName = "public" Then
 					strMsg = "You can't remove users from the 'public' role."
-					MsgBox(strMsg, 48, "Protected Role")
+					MsgBox(strMsg, MsgBoxStyle.Exclamation, "Protected Role")
 				Else
 					strMsg = "Do you want to remove the '" & strCurrUser & "' from the '" & rsRoleName & "' role?"
-					If MsgBox(strMsg, 36, "Remove User from Role") = 6 Then
+					If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Remove User from Role") = MsgBoxResult.Yes Then
 						For intCtr = 1 To dmoDB.DatabaseRoles.Count
 							objRole = dmoDB.DatabaseRoles.Item(intCtr)
 							If objRole.Name = rsRoleName Then
@@ -545,10 +545,10 @@ ErrGetServers:
 			If Button = 2 And .SelectedIndex >= 0 Then
 				If Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstUsers, .SelectedIndex) = "dbo" Then
 					strMsg = "You can't remove the 'dbo' (sysadmin) user."
-					MsgBox(strMsg, 48, "Protected User")
+					MsgBox(strMsg, MsgBoxStyle.Exclamation, "Protected User")
 				Else
 					strMsg = "Remove '" & Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstUsers, .SelectedIndex) & "' as a '" & Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstDatabases, lstDatabases.SelectedIndex) & "' user?"
-					If MsgBox(strMsg, 36, "Remove Database User") = 6 Then
+					If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Remove Database User") = MsgBoxResult.Yes Then
 						For intCtr = 1 To dmoDB.Users.Count
 							If dmoDB.Users.Item(intCtr).Name = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstUsers, .SelectedIndex) Then
 								dmoDB.Users.Item(intCtr).Remove()
@@ -702,9 +702,8 @@ ErrGetServers:
 			If Button = 2 And .SelectedIndex >= 0 Then
 				strPerm = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstPerms, .SelectedIndex)
 				If InStr(strPerm, "(public)") > 0 Then
-					strMsg = "Do you want to remove all 'public' permissions from this object?" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "You cannot restore the public permissions without using Enterprise Manager or performing many manual OSQL commands. Back up your database before proceeding."
-					' 20 is Yes/No with a critical icon.
-					If MsgBox(strMsg, 20, "Remove Public Properties from Selected Object") = 6 Then
+					strMsg = "Do you want to remove all 'public' permissions from this object?" & vbCrLf & vbCrLf & "You cannot restore the public permissions without using Enterprise Manager or performing many manual OSQL commands. Back up your database before proceeding."
+					If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "Remove Public Properties from Selected Object") = MsgBoxResult.Yes Then
                         ' Late-bound call on the stored object, so this line serves tables, views,
                         ' procedures and functions. All object privileges of public are revoked,
                         ' not only the selected one.
@@ -735,10 +734,10 @@ ErrGetServers:
                     ' The "Right (user)" text is matched exactly by AddOrRevokePerm, so both
                     ' formats must change together.
                     lstPerms.Items.Add(objPerm.PrivilegeTypeName & " (" & Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstUsers, lstUsers.SelectedIndex) & ")")
-                    ' 1 is CheckState.Checked for explicit user grants. Role rights and public
-                    ' rights (2, Indeterminate) are applied afterwards, so a right held both ways
-                    ' ends up Indeterminate and disabled.
-                    SetPermBoxes((objPerm.PrivilegeTypeName), 1)
+                    ' Explicit user grants are Checked. Role rights and public rights
+                    ' (Indeterminate) are applied afterwards, so a right held both ways ends up
+                    ' Indeterminate and disabled.
+                    SetPermBoxes((objPerm.PrivilegeTypeName), System.Windows.Forms.CheckState.Checked)
                 End If
 			Next 
 		End If
@@ -759,7 +758,7 @@ ErrGetServers:
 				If objPerm.ObjectName = dmoObject.Name Then
 					lstPerms.Items.Add(objPerm.PrivilegeTypeName & " (public)")
 					intCtr = intCtr + 1 'public perms exist
-					SetPermBoxes((objPerm.PrivilegeTypeName), 2)
+					SetPermBoxes((objPerm.PrivilegeTypeName), System.Windows.Forms.CheckState.Indeterminate)
 				End If
 			End If
 		Next 
@@ -865,8 +864,8 @@ ErrGetServers:
             End If
 		Next 
 		
-		' 1 is CheckState.Checked, which grants. Any other value revokes.
-		If intValue = 1 Then
+		' Checked grants. Any other value revokes.
+		If intValue = System.Windows.Forms.CheckState.Checked Then
 			If Not blnPermExists Then
 				' Skips the grant when the user already holds this right explicitly.
 				dmoObject.Grant(lngDMOPriv, "[" & Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstUsers, lstUsers.SelectedIndex) & "]")
@@ -954,6 +953,6 @@ ErrGetServers:
 		
 Err_AddLogin: 
 		Me.Cursor = System.Windows.Forms.Cursors.Default
-		MsgBox(Err.Description, 16, "Unable to Add Login")
+		MsgBox(Err.Description, MsgBoxStyle.Critical, "Unable to Add Login")
 	End Sub
 End Class
