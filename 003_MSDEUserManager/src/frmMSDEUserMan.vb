@@ -264,11 +264,11 @@ Err_Connect:
 LoadServers: 
 		On Error GoTo ErrGetServers
 		dmoApp = New SQLDMO.Application
-		Dim strTheServers As SQLDMO.NameList = dmoApp.ListAvailableSQLServers()
+		Dim objServers As SQLDMO.NameList = dmoApp.ListAvailableSQLServers()
 		
 		'Load the servers into the list box
-		For intCtr = 1 To strTheServers.Count
-			lstServers.Items.Add(strTheServers.Item(intCtr))
+		For intCtr = 1 To objServers.Count
+			lstServers.Items.Add(objServers.Item(intCtr))
 		Next 
 		
 		tabMain.TabPages.Item(1).Enabled = False
@@ -446,23 +446,23 @@ ErrGetServers:
 	
 	Private Sub lstRoles_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstRoles.MouseDown
 		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim rsRoleName As String
+		Dim strRoleName As String
 		Dim objRole As SQLDMO.DatabaseRole
 		With lstRoles
 			'Remove user from this database user role
 			If Button = 2 And .SelectedIndex >= 0 Then
-				rsRoleName = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstRoles, .SelectedIndex)
+				strRoleName = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstRoles, .SelectedIndex)
 				
 				'Prevent developer from removing the user from the most basic database role
-				If rsRoleName = "public" Then
+				If strRoleName = "public" Then
 					strMsg = "You can't remove users from the 'public' role."
 					MsgBox(strMsg, MsgBoxStyle.Exclamation, "Protected Role")
 				Else
-					strMsg = "Do you want to remove the '" & strCurrUser & "' from the '" & rsRoleName & "' role?"
+					strMsg = "Do you want to remove the '" & strCurrUser & "' from the '" & strRoleName & "' role?"
 					If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Remove User from Role") = MsgBoxResult.Yes Then
 						For intCtr = 1 To dmoDB.DatabaseRoles.Count
 							objRole = dmoDB.DatabaseRoles.Item(intCtr)
-							If objRole.Name = rsRoleName Then
+							If objRole.Name = strRoleName Then
 								objRole.DropMember(strCurrUser)
 								Exit For
 							End If
