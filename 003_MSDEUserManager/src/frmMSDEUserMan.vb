@@ -478,6 +478,9 @@ ErrGetServers:
 	End Sub
 	
 	Private Sub lstServers_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstServers.SelectedIndexChanged
+		' Mono raises this again when a click on the chosen server ends, also after the double-click
+		' that connects to it; that server's lists stay.
+		If Microsoft.VisualBasic.Compatibility.VB6.GetItemString(lstServers, lstServers.SelectedIndex) = strServer Then Exit Sub
         ResetForm()
 		cmdConnect.Enabled = True
 	End Sub

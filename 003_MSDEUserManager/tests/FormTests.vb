@@ -96,8 +96,13 @@ Public Class FormTests
 
     <Fact>
     Public Sub Connect_ListsLoginsAndUserDatabases()
-        Pick(form.lstServers, "(local)")
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.lstServers, New Object() {EventArgs.Empty})
+        'A double-click on the first server, press and release twice, as the list box gets it
+        For clicks As Integer = 1 To 2
+            For Each handler As String In {"OnMouseDown", "OnMouseUp"}
+                GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.lstServers, New Object() {New MouseEventArgs(MouseButtons.Left, clicks, 5, 5, 0)})
+            Next
+        Next
+        Assert.Equal("(local)", form.lstServers.Text)
         Assert.Contains("HARBOR\mlopez", Items(form.lstLogins))
         Assert.Contains("sa", Items(form.lstLogins))
         Assert.Equal({"Freight", "Payroll"}, Items(form.lstDatabases))
